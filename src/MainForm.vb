@@ -443,6 +443,7 @@ Public Class MainForm
         For i = 0 To curProcess.Length - 1
 
 
+            Try
             If curProcess(i).ProcessName = "CDM21216_Setup" Or
                 curProcess(i).ProcessName = "CP210xVCPInstaller_x64" Or
                 curProcess(i).ProcessName = "CP210xVCPInstaller_x86" Then
@@ -451,6 +452,8 @@ Public Class MainForm
                 Catch ex As Exception
                 End Try
             End If
+            Catch ex As InvalidOperationException ' the process ended during the scan
+            End Try
         Next
     End Sub
     Public Function Check_Driver_Process_Active(ByVal ProcName As String) As Boolean
@@ -460,9 +463,12 @@ Public Class MainForm
         For i = 0 To curProcess.Length - 1
 
 
+            Try
             If curProcess(i).ProcessName = ProcName Then
                 Return True
             End If
+            Catch ex As InvalidOperationException ' the process ended during the scan
+            End Try
         Next
         Return False
     End Function
@@ -902,6 +908,8 @@ Public Class MainForm
 
     Private Sub MainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
+        ' Mono raises Shown again on Me.Show() below, so this work runs once per start.
+        RemoveHandler Shown, AddressOf MainForm_Shown
         'FORCE INVISIBLE
 
         Me.Hide()
