@@ -183,13 +183,13 @@ Public Class MainForm
                 End If
             End If
 
-            ' For brand models 13 to 15, selection follows TargetType and the file's brand model
-            ' rather than revision.
+            ' For brand models 13 to 15, selection follows the device type and the file's brand
+            ' model rather than revision.
             If (SI_BrandModel > 12) And (SI_BrandModel < 16) Then
-                If TargetType(i) = 3 Then
+                If SI_DeviceType = 3 Then
                     DevToGo(i) = -1
                 Else
-                    If (TargetType(i) = 1) And (SI_BrandModel = Header_BrandModel) Then
+                    If (SI_DeviceType = 1) And (SI_BrandModel = Header_BrandModel) Then
                         DevToGo(i) = -1
                     End If
                 End If
