@@ -710,6 +710,8 @@ Public Class MainForm
             ' The cap of 100 blocks keeps writes inside DevIndex, DevToGo, TargetRev and
             ' TargetType, which hold 101 entries each.
             If NumberofDevs >= 100 Then Return False
+            ' A leftover shorter than a header can't start another block.
+            If Index + HeaderSize > TotalBytes Then Return False
             Get_Header(Index)
             If Header_Descriptor <> &H9221 Then Return False
             ' Reaching exactly TotalBytes ends the chain. Any shorter leftover must start another

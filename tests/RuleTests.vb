@@ -14,6 +14,7 @@ Public Class RuleTests
             {"File too small", New Byte(30) {}},
             {"Incorrect file structure", WrongDescriptor},
             {"Incorrect file structure ", Good.Take(Good.Length - 1).ToArray()},
+            {"Incorrect file structure   ", Good.Concat(New Byte(4) {}).ToArray()},
             {"Incorrect file structure  ", File.ReadAllBytes(UpdateFile(Enumerable.Repeat({5, 1, 2, 1, 0, 0}, 101).ToArray()))}}
         For Each Bad As KeyValuePair(Of String, Byte()) In Cases
             Dim FileName As String = Path.Combine(Work, "bad.bin")
