@@ -283,7 +283,6 @@ Public Class MainForm
     ''' </summary>
     Public Sub QueryPorts(ByVal InitialCase As Boolean)
         Dim i As Integer
-        Dim DisplayString As String = ""
         Dim PortFound As Boolean = False
         Dim Port_Name_Check = ""
         Dim PortName_b As String = ""
@@ -337,7 +336,7 @@ Public Class MainForm
 
                         Try
                             If SendIDRequest(0) Then
-                                DetectorPort = Port_Name_Check & ""
+                                DetectorPort = Port_Name_Check
                                 CheckConfiguration()
                                 ThePort.Close()
                                 Exit Sub
@@ -380,7 +379,7 @@ Public Class MainForm
 
 
                             If SendIDRequest(0) Then
-                                DetectorPort = Port_Name_Check & ""
+                                DetectorPort = Port_Name_Check
                                 CheckConfiguration()
                                 ThePort.Close()
 
@@ -585,7 +584,7 @@ Public Class MainForm
             ThePort.Write(CommandPacket, 0, 4)
             ThePort.ReadTimeout = 50
             Dim returnvalue As Byte = CByte(ThePort.ReadByte)
-            SendSimplexStart = Int(1)
+            SendSimplexStart = 1
         Catch ex As Exception
             SendSimplexStart = False
         End Try
@@ -605,7 +604,7 @@ Public Class MainForm
             ThePort.Write(CommandPacket, 0, 4)
             ThePort.ReadTimeout = 150
             Dim returnvalue As Byte = CByte(ThePort.ReadByte)
-            SendSimplexStartApp = Int(1)
+            SendSimplexStartApp = 1
         Catch ex As Exception
             SendSimplexStartApp = False
         End Try
@@ -767,12 +766,11 @@ Public Class MainForm
         Dim CurrentPointer As Integer
         Dim j As Integer
         Dim ErrorMessage As String = ""
-        Dim LengthInBlock As Integer = 0
         Dim AbortError As Boolean = False
         Dim SuccessFlag As Boolean = False
         Progress.Maximum = TotalBytes
         Try
-            ThePort.PortName = DetectorPort & ""
+            ThePort.PortName = DetectorPort
             ThePort.Open()
         Catch ex As Exception
             FileClose(1)
@@ -848,7 +846,6 @@ Public Class MainForm
                     AbortError = True
                     ErrorMessage = "Device connection cannot be establised on selected port!"
                 End If
-                LengthInBlock += 1
             End If
         Next
         ' Header_BrandModel here is from the last Get_Header call in the loop above. The
