@@ -436,18 +436,18 @@ Public Class MainForm
         End If
     End Function
     Public Sub Kill_Active_Driver_Process()
-        Dim curProcess As Process()
-        curProcess = Process.GetProcesses
+        Dim Processes As Process()
+        Processes = Process.GetProcesses
         Dim i As Integer
-        For i = 0 To curProcess.Length - 1
+        For i = 0 To Processes.Length - 1
 
 
             Try
-            If curProcess(i).ProcessName = "CDM21216_Setup" Or
-                curProcess(i).ProcessName = "CP210xVCPInstaller_x64" Or
-                curProcess(i).ProcessName = "CP210xVCPInstaller_x86" Then
+            If Processes(i).ProcessName = "CDM21216_Setup" Or
+                Processes(i).ProcessName = "CP210xVCPInstaller_x64" Or
+                Processes(i).ProcessName = "CP210xVCPInstaller_x86" Then
                 Try
-                    curProcess(i).Kill()
+                    Processes(i).Kill()
                 Catch ex As Exception
                 End Try
             End If
@@ -456,14 +456,14 @@ Public Class MainForm
         Next
     End Sub
     Public Function Check_Driver_Process_Active(ByVal ProcName As String) As Boolean
-        Dim curProcess As Process()
-        curProcess = Process.GetProcesses
+        Dim Processes As Process()
+        Processes = Process.GetProcesses
         Dim i As Integer
-        For i = 0 To curProcess.Length - 1
+        For i = 0 To Processes.Length - 1
 
 
             Try
-            If curProcess(i).ProcessName = ProcName Then
+            If Processes(i).ProcessName = ProcName Then
                 Return True
             End If
             Catch ex As InvalidOperationException ' the process ended during the scan
@@ -511,7 +511,7 @@ Public Class MainForm
             Else
                 PendIDRequest = (returnvalue = CODE_ack)
             End If
-        Catch errror As System.TimeoutException
+        Catch ex As System.TimeoutException
             PendIDRequest = False
         End Try
     End Function
@@ -528,7 +528,7 @@ Public Class MainForm
             Else
                 PendErase = False
             End If
-        Catch errror As System.TimeoutException
+        Catch ex As System.TimeoutException
             PendErase = False
         End Try
     End Function
@@ -544,7 +544,7 @@ Public Class MainForm
             Else
                 PendAck = (returnvalue = CODE_ack)
             End If
-        Catch errror As System.TimeoutException
+        Catch ex As System.TimeoutException
             PendAck = False
         End Try
     End Function
