@@ -39,7 +39,7 @@ Public Class MainForm
     Const CODE_ack As Integer = &H91
 
     ''' <summary>
-    ''' Only the first 22 of these 32 bytes are read as fields.
+    ''' Only the first 20 of these 32 bytes are read as fields.
     ''' </summary>
     Const HeaderSize As Integer = 32
     Const TEST As Boolean = False
@@ -674,7 +674,7 @@ Public Class MainForm
 #Region "FILE OPERATİONS"
     ''' <summary>
     ''' Header layout at Index: a 2-byte descriptor, a 4-byte data size, a 4-byte crop size, then
-    ''' brand model, device type, revision, major and minor as 2 bytes each. These are 22 of the 32
+    ''' brand model, device type, revision, major and minor as 2 bytes each. These are 20 of the 32
     ''' header bytes, read in machine byte order. It overwrites the shared Header_* fields, so call
     ''' it again before reading them for another block.
     ''' </summary>
