@@ -5,7 +5,7 @@ Public Class MainForm
     Dim SerialPortsLastCount As Integer = 0
     Dim DetectorPort As String = ""
     Dim TestSw As String = ""
-    Dim AllPorts As String() = {} ' This is an empty array now.
+    Dim AllPorts As String() = {}
 
     Dim FileOK As Boolean = True
     Dim UpdateOK As Boolean = True
