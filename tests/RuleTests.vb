@@ -1,4 +1,4 @@
-''' <summary>The rules and error paths that the jobs rest on.</summary>
+''' <summary>The file, configuration, detection and update rules under those actions, with their error paths.</summary>
 Public Class RuleTests
 
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-''' <summary>One test a job, through MainForm as the program joins it.</summary>
-Public Class JobTests
+''' <summary>One test for each thing a user does, through MainForm as the program starts it.</summary>
+Public Class UserActionTests
 
     <Fact>
     Public Sub StartShowsTheMainFormWithItsResources()
